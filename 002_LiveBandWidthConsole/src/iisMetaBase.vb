@@ -221,7 +221,7 @@ End Class
 
 #End Region
 #Region "Common Functions Class"
-Module common
+Public Module common
     Public Sub WriteLog(ByVal strMessage As String) ' Writes Log
 
         Dim intDay, intMonth, intYear As Integer
