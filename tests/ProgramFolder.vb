@@ -81,16 +81,18 @@ Module ProgramFolder
         Return CType(doc.SelectSingleNode("//node[@path='" & path & "']"), Xml.XmlElement).GetAttribute(name)
     End Function
 
-    ' Answers each message box that opens while action runs; returns their texts.
+    ' Answers each dialog that opens while action runs (message boxes, and forms shown with
+    ' ShowDialog); returns their texts.
     Function Answering(ByVal answer As DialogResult, ByVal action As Action) As List(Of String)
         Dim texts As New List(Of String)
         Dim running As Boolean = True
+        Dim field As Reflection.FieldInfo = GetType(MessageBox).GetNestedType("MessageBoxForm", Reflection.BindingFlags.NonPublic).GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
         Dim watcher As New Threading.Thread(Sub()
                                                 While running
                                                     For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
-                                                        If f.GetType.Name = "MessageBoxForm" AndAlso f.Visible AndAlso f.DialogResult = DialogResult.None Then
+                                                        If f.Modal AndAlso f.Visible AndAlso f.DialogResult = DialogResult.None Then
                                                             SyncLock texts
-                                                                texts.Add(CStr(f.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f)))
+                                                                texts.Add(If(f.GetType.Name = "MessageBoxForm", CStr(field.GetValue(f)), f.Text))
                                                             End SyncLock
                                                             f.DialogResult = answer
                                                         End If
@@ -107,6 +109,26 @@ Module ProgramFolder
         End Try
         Return texts
     End Function
+
+    ' The main window once its sites are loaded.
+    Function OpenMain() As MainForm
+        Dim f As New MainForm
+        f.Show()
+        WaitFor(Function() f.StatusBar1.Panels(0).Text.Contains("Total domains") And f.cmbDomains.Items.Count > 0)
+        Return f
+    End Function
+
+    Sub AddSite(ByVal number As Integer, ByVal name As String, ByVal format As String, Optional ByVal bytesSent As String = "True")
+        Dim doc As New Xml.XmlDocument
+        doc.Load(Path.Combine(Base, "metabase.xml"))
+        Dim e As Xml.XmlElement = doc.CreateElement("node")
+        For Each a As String() In {({"path", "W3SVC/" & number}), ({"class", "IIsWebServer"}), ({"ServerComment", name}), ({"LogType", "1"}), ({"LogExtFileBytesSent", bytesSent}), ({"LogfileDirectory", "%WinDir%\System32\LogFiles"}), ({"ServerState", "2"}),
+                                   ({"LogPluginClsId", CType(doc.SelectSingleNode("//node[@path='logging/" & format & "']"), Xml.XmlElement).GetAttribute("LogModuleID")})}
+            e.SetAttribute(a(0), a(1))
+        Next
+        doc.DocumentElement.AppendChild(e)
+        doc.Save(Path.Combine(Base, "metabase.xml"))
+    End Sub
 
     ' Waits, pumping the forms' messages, until done holds or 30 seconds pass.
     Sub WaitFor(ByVal done As Func(Of Boolean))
