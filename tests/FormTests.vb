@@ -159,7 +159,7 @@ Public Class FormTests
         g.btnSave.PerformClick()
         Assert.Equal(50.0, CDbl(Sql("select TrafficLimit from T_domains where domainID='W3SVC1'")))
         File.WriteAllText(Path.Combine(W3SVC1, "ex261201.log"), "#Fields: date sc-bytes" & vbCrLf & Date.Today.ToString("yyyy-MM-dd") & " 104857600" & vbCrLf)
-        RunConsole()
+        Assert.Contains("Limit exceeded! Stopping website", RunConsole())
         Assert.Equal("4", Attribute("W3SVC/1", "ServerState"))
 
         f = New SettingsForm
