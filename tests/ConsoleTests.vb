@@ -46,9 +46,9 @@ Public Class ConsoleTests
         Directory.SetLastWriteTime(Path.Combine(Base, "db"), Date.Today)
         Assert.Equal("BAD", common.checkEvaluation())
         ' The placeholder that setup writes becomes today's date.
-        Microsoft.Win32.Registry.LocalMachine.CreateSubKey("Software\FenvaTor\LiveBandWidth\2.0").SetValue("volume", "14920101005896")
+        SetRegistry(EvalKey, "volume", "14920101005896")
         Assert.Equal("EVAL-0", common.checkEvaluation())
-        Microsoft.Win32.Registry.LocalMachine.DeleteSubKeyTree("Software\FenvaTor\LiveBandWidth\2.0")
+        Microsoft.Win32.Registry.LocalMachine.DeleteSubKeyTree(EvalKey)
         Assert.Equal("BAD", common.checkEvaluation())
     End Sub
 

@@ -11,7 +11,7 @@ Module ProgramFolder
     Public ReadOnly Repo As String = Path.GetFullPath(Path.Combine(Base, "../../../../"))
     Public ReadOnly WinDir As String = Path.Combine(Base, "windows")
     Public ReadOnly W3SVC1 As String = Path.Combine(WinDir, "System32/LogFiles/W3SVC1")
-    Const EvalKey As String = "Software\FenvaTor\LiveBandWidth\2.0"
+    Public Const EvalKey As String = "Software\FenvaTor\LiveBandWidth\2.0"
 
     ' The programs read their folder as BaseDirectory with its closing slash, which the test
     ' runner's AppDomain leaves out.
@@ -32,7 +32,7 @@ Module ProgramFolder
         File.Copy(Path.Combine(Repo, "002_LiveBandWidthConsole/src/db/LiveBandWidth.mdb"), Path.Combine(Base, "db/LiveBandWidth.mdb"), True)
         File.Copy(Path.Combine(Repo, "bin/logparser"), Path.Combine(Base, "logparser"), True)
         Directory.CreateDirectory(W3SVC1)
-        Registry.LocalMachine.CreateSubKey("SOFTWARE\Microsoft\Windows NT\CurrentVersion").SetValue("PathName", WinDir)
+        SetRegistry("SOFTWARE\Microsoft\Windows NT\CurrentVersion", "PathName", WinDir)
         Install(Date.Today)
         Process.Start("chmod", "+x """ & Base & "logparser"" """ & Base & "LiveBandWidthConsole.exe""").WaitForExit()
         Environment.SetEnvironmentVariable("PATH", Base & ":" & Environment.GetEnvironmentVariable("PATH"))
@@ -40,8 +40,15 @@ Module ProgramFolder
 
     ' The evaluation's install date, as setup and the first run leave it: registry and db folder.
     Sub Install(ByVal day As Date)
-        Registry.LocalMachine.CreateSubKey(EvalKey).SetValue("volume", "1492" & day.ToString("ddMMyy") & "5896")
+        SetRegistry(EvalKey, "volume", "1492" & day.ToString("ddMMyy") & "5896")
         Directory.SetLastWriteTime(Path.Combine(Base, "db"), day)
+    End Sub
+
+    ' Closed at once, so that the console run as a process reads it.
+    Sub SetRegistry(ByVal key As String, ByVal name As String, ByVal value As String)
+        Using k As RegistryKey = Registry.LocalMachine.CreateSubKey(key)
+            k.SetValue(name, value)
+        End Using
     End Sub
 
     Sub SetKey(ByVal key As String, ByVal value As String)
