@@ -88,13 +88,14 @@ Namespace Global.System.Data.OleDb
             Me.Connection = connection
         End Sub
 
-        ' The Jet text made SQLite's: top N becomes limit N, and the i-th @name takes the i-th
-        ' parameter added, whatever its name. Dates are stored as yyyy-MM-dd HH:mm:ss text.
+        ' The Jet text made SQLite's: top N becomes limit N, and the i-th @name outside a quoted
+        ' string takes the i-th parameter added, whatever its name. Dates are stored as yyyy-MM-dd HH:mm:ss text.
         Private Function Build() As SqliteCommand
             Dim sql As String = Regex.Replace(CommandText, "^\s*select\s+top\s+(\d+)\s+(.*)$", "select $2 limit $1", RegexOptions.IgnoreCase Or RegexOptions.Singleline)
             Dim cmd As New SqliteCommand(Connection.Sqlite)
             Dim i As Integer = 0
-            sql = Regex.Replace(sql, "@\w+", Function(m)
+            sql = Regex.Replace(sql, "'[^']*'|@\w+", Function(m)
+                                               If m.Value.StartsWith("'") Then Return m.Value
                                                Dim p As OleDbParameter = Parameters.List(i)
                                                Dim value As Object = p.Value
                                                If p.OleDbType = OleDbType.Date Then value = CDate(value).ToString("yyyy-MM-dd HH:mm:ss")
