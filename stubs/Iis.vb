@@ -98,9 +98,10 @@ Public Class IisNode
     End Sub
     Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
         Dim children As New List(Of IisNode)
+        Dim parent As String = Prop("path") & "/"
         For Each e As XmlElement In node.ParentNode.SelectNodes("node")
             Dim p As String = e.GetAttribute("path")
-            If p.StartsWith(Prop("path") & "/", StringComparison.OrdinalIgnoreCase) AndAlso p.IndexOf("/", Prop("path").Length + 1) < 0 Then children.Add(New IisNode(e, file))
+            If p.StartsWith(parent, StringComparison.OrdinalIgnoreCase) AndAlso p.IndexOf("/", parent.Length) < 0 Then children.Add(New IisNode(e, file))
         Next
         Return children.GetEnumerator()
     End Function

@@ -3,6 +3,8 @@ Imports ConsoleLogParser = LiveBandWidthConsole.LogParser
 Public Class ConsoleTests
     Sub New()
         Prepare()
+        ' As ProcessLogs sets it, for the limit check called on its own.
+        ConsoleLogParser.strConnString = Replace(common.readKey("ConnectionString"), "$$PATH$$", Base)
     End Sub
 
     Private Function LogFolder(ByVal site As Integer) As String
@@ -104,7 +106,6 @@ Public Class ConsoleTests
     ' EnableNotify exactly "True", and as HTML where asked.
     <Fact>
     Sub TrafficLimitActions()
-        ConsoleLogParser.strConnString = Replace(common.readKey("ConnectionString"), "$$PATH$$", Base)
         Daily("W3SVC1", "Default Web Site", 600, Date.Today)
         Using smtp As New SmtpListener
             SetKey("EnableNotify", "true")
@@ -135,7 +136,6 @@ Public Class ConsoleTests
     ' a short month's end.
     <Fact>
     Sub BillingCycleStart()
-        ConsoleLogParser.strConnString = Replace(common.readKey("ConnectionString"), "$$PATH$$", Base)
         Dim today As Date = Date.Today
         Dim last As Date = today.AddMonths(-1)
         Dim cases As New List(Of Tuple(Of Integer, Date, Boolean)) From {

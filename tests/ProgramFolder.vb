@@ -12,6 +12,7 @@ Module ProgramFolder
     Public ReadOnly WinDir As String = Path.Combine(Base, "windows")
     Public ReadOnly W3SVC1 As String = Path.Combine(WinDir, "System32/LogFiles/W3SVC1")
     Public Const EvalKey As String = "Software\FenvaTor\LiveBandWidth\2.0"
+    Private ReadOnly OnPath As Boolean = PutOnPath()
 
     ' The programs read their folder as BaseDirectory with its closing slash, which the test
     ' runner's AppDomain leaves out.
@@ -30,13 +31,18 @@ Module ProgramFolder
         File.Copy(Path.Combine(Repo, "002_LiveBandWidthConsole/src/Settings.xml"), Path.Combine(Base, "Settings.xml"), True)
         File.Copy(Path.Combine(Repo, "stubs/metabase.xml"), Path.Combine(Base, "metabase.xml"), True)
         File.Copy(Path.Combine(Repo, "002_LiveBandWidthConsole/src/db/LiveBandWidth.mdb"), Path.Combine(Base, "db/LiveBandWidth.mdb"), True)
-        File.Copy(Path.Combine(Repo, "bin/logparser"), Path.Combine(Base, "logparser"), True)
         Directory.CreateDirectory(W3SVC1)
         SetRegistry("SOFTWARE\Microsoft\Windows NT\CurrentVersion", "PathName", WinDir)
         Install(Date.Today)
+    End Sub
+
+    ' Once: the folder on PATH, with logparser and the run bits, as the README's start commands have it.
+    Function PutOnPath() As Boolean
+        File.Copy(Path.Combine(Repo, "bin/logparser"), Path.Combine(Base, "logparser"), True)
         Process.Start("chmod", "+x """ & Base & "logparser"" """ & Base & "LiveBandWidthConsole.exe""").WaitForExit()
         Environment.SetEnvironmentVariable("PATH", Base & ":" & Environment.GetEnvironmentVariable("PATH"))
-    End Sub
+        Return True
+    End Function
 
     ' The evaluation's install date, as setup and the first run leave it: registry and db folder.
     Sub Install(ByVal day As Date)
