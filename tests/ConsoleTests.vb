@@ -55,7 +55,8 @@ Public Class ConsoleTests
     End Sub
 
     ' C3 in each format: a second run adds nothing, a line added later adds only its bytes, days of
-    ' one month add up in the monthly row; an unknown format and a missing folder are skipped.
+    ' one month add up in the monthly row, a total that can't be stored is read again by the next
+    ' run; an unknown format and a missing folder are skipped.
     <Fact>
     Sub EachLogFormatIsSummedOnce()
         AddSite(2, "iis site", "Microsoft IIS Log File Format")
@@ -79,9 +80,14 @@ Public Class ConsoleTests
         Assert.Contains("Maybe no data found for this run?", RunConsole())
         Assert.Equal(4.0, MB("T_Daily_BandWidth", "W3SVC3", "2026-12-01"))
         File.AppendAllText(ncsa, "1.2.3.4 - - [01/Dec/2026:12:00:00 +0100] ""GET / HTTP/1.1"" 200 1048576" & vbLf)
+        Sql("create trigger refused before update on T_Daily_BandWidth begin select raise(abort, 'constraint failed'); end")
+        Assert.Contains("constraint failed", RunConsole())
+        Assert.Equal(4.0, MB("T_Daily_BandWidth", "W3SVC3", "2026-12-01"))
+        Sql("drop trigger refused")
+        File.AppendAllText(ncsa, "1.2.3.4 - - [01/Dec/2026:13:00:00 +0100] ""GET / HTTP/1.1"" 200 1048576" & vbLf)
         RunConsole()
-        Assert.Equal(5.0, MB("T_Daily_BandWidth", "W3SVC3", "2026-12-01"))
-        Assert.Equal(5.0, MB("T_Monthly_BandWidth", "W3SVC3", "2026-12-01"))
+        Assert.Equal(6.0, MB("T_Daily_BandWidth", "W3SVC3", "2026-12-01"))
+        Assert.Equal(6.0, MB("T_Monthly_BandWidth", "W3SVC3", "2026-12-01"))
         Assert.Equal(1L, CLng(Sql("select count(*) from T_Daily_BandWidth where domainID='W3SVC3'")))
     End Sub
 
@@ -120,7 +126,8 @@ Public Class ConsoleTests
             Assert.Equal("0", Attribute("W3SVC/1", "ServerAutoStart"))
             ConsoleLogParser.checkDomainAction("W3SVC1", "Default Web Site", 1, 500, 0, 1)
             SetKey("EnableHtmlEmail", "True")
-            StartWebSite("W3SVC1")
+            LiveBandWidthConsole.iisCommon.StartWebSite("W3SVC1")
+            Assert.Equal("1", Attribute("W3SVC/1", "ServerAutoStart"))
             ConsoleLogParser.checkDomainAction("W3SVC1", "Default Web Site", 1, 500, 2, 1)
             WaitFor(Function() smtp.Mails.Count = 2)
             Assert.Contains("Default Web Site has used 600.00 MB of its 500 MB", smtp.Mails(0))

@@ -1,8 +1,10 @@
 Public Class FormTests
     Implements IDisposable
 
+    ' Controls touched off their own thread throw, as Windows Forms has it while debugging.
     Sub New()
         Prepare()
+        Control.CheckForIllegalCrossThreadCalls = True
     End Sub
 
     Sub Dispose() Implements IDisposable.Dispose
@@ -52,18 +54,21 @@ Public Class FormTests
         Assert.Equal("Default Web Site", f.lvDomainsData.Items(0).Text)
     End Sub
 
-    ' G3 and G4: an empty database offers to analyze; Analyze runs the console and the controls
-    ' come back when it ends.
+    ' G3 and G4: an empty database offers to analyze, and so does Analyze; each runs the console,
+    ' and the controls come back when it ends.
     <Fact>
     Sub EmptyDatabaseAndAnalyze()
         File.WriteAllText(Path.Combine(W3SVC1, "ex261201.log"), "#Fields: date sc-bytes" & vbCrLf & "2026-12-01 1048576" & vbCrLf)
         Dim f As MainForm = Nothing
-        Dim texts As List(Of String) = Answering(DialogResult.No, Sub()
-                                                                       f = OpenMain()
-                                                                       WaitFor(Function() Sql("select count(*) from T_domains") > 0)
-                                                                       Threading.Thread.Sleep(1000)
-                                                                   End Sub)
+        Dim texts As List(Of String) = Answering(DialogResult.Yes, Sub()
+                                                                        f = OpenMain()
+                                                                        Assert.False(f.btnExecute.Enabled Or f.MenuSettings.Enabled)
+                                                                        WaitFor(Function() f.btnExecute.Enabled)
+                                                                    End Sub)
         Assert.Contains("Bandwidth data is not available.", texts.Single())
+        Assert.True(f.MenuSettings.Enabled And f.MenuItem7.Enabled)
+        Assert.Equal(1.0, CDbl(Sql("select TotalBandWidth from T_Monthly_BandWidth")))
+        File.WriteAllText(Path.Combine(W3SVC1, "ex261202.log"), "#Fields: date sc-bytes" & vbCrLf & "2026-12-02 1048576" & vbCrLf)
         texts = Answering(DialogResult.Yes, Sub()
                                                 f.btnExecute.PerformClick()
                                                 Assert.False(f.MenuItem7.Enabled)
@@ -71,7 +76,7 @@ Public Class FormTests
                                             End Sub)
         Assert.Contains("Are you sure you want to analyze all log files?", texts.Single())
         Assert.True(f.MenuSettings.Enabled And f.MenuItem7.Enabled)
-        Assert.Equal(1.0, CDbl(Sql("select TotalBandWidth from T_Monthly_BandWidth")))
+        Assert.Equal(2.0, CDbl(Sql("select TotalBandWidth from T_Monthly_BandWidth")))
     End Sub
 
     ' G5: one site's and all sites' days between two dates, with the GB total in the title (five
@@ -166,12 +171,14 @@ Public Class FormTests
         f.Show()
         f.btnStart.PerformClick()
         Assert.Equal("2", Attribute("W3SVC/1", "ServerState"))
+        Assert.Equal("1", Attribute("W3SVC/1", "ServerAutoStart"))
         f.btnStop.PerformClick()
         Assert.Equal("4", Attribute("W3SVC/1", "ServerState"))
+        Assert.Equal("0", Attribute("W3SVC/1", "ServerAutoStart"))
     End Sub
 
     ' G8: Global settings load, refuse a notification text without its variables, save to
-    ' Settings.xml, the sites that are not custom and the web interface's user.
+    ' Settings.xml, the sites that are not custom and the web interface's user, in any culture.
     <Fact>
     Sub GlobalSettings()
         LiveBandWidthConsole.LogParser.insertDomain("W3SVC1", "Default Web Site")
@@ -184,13 +191,23 @@ Public Class FormTests
         Dim texts As List(Of String) = Answering(DialogResult.OK, Sub() f.btnSave.PerformClick())
         Assert.Equal("$$traffic$$ variable must be exists", texts.Single())
         f.txtNotification.Text &= " $$traffic$$"
-        f.txtDefaultTrafficLimit.Text = "700"
-        f.rbBoth.Checked = True
-        f.txtUid.Text = "boss"
-        f.btnSave.PerformClick()
-        Assert.Equal("700", common.readKey("DefaultTrafficLimit"))
+        ' Saved where 700,5 is 700.5; sites found later take that default too.
+        Dim culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+        Try
+            f.txtDefaultTrafficLimit.Text = "700,5"
+            f.rbBoth.Checked = True
+            f.txtUid.Text = "boss"
+            f.btnSave.PerformClick()
+            LiveBandWidth.LogParser.insertDomain("W3SVC2", "Other")
+            LiveBandWidthConsole.LogParser.insertDomain("W3SVC3", "Third")
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+        End Try
+        Assert.Equal("700,5", common.readKey("DefaultTrafficLimit"))
         Assert.Equal("True", common.readKey("EnableNotify"))
-        Assert.Equal(700.0, CDbl(Sql("select TrafficLimit from T_domains where domainID='W3SVC1'")))
+        Assert.Equal(700.5, CDbl(Sql("select TrafficLimit from T_domains where domainID='W3SVC1'")))
+        Assert.Equal(1401.0, CDbl(Sql("select sum(TrafficLimit) from T_domains where domainID<>'W3SVC1'")))
         Assert.Equal(2L, CLng(Sql("select TrafficAction from T_domains where domainID='W3SVC1'")))
         Assert.Equal("boss", Sql("select uid from users"))
     End Sub

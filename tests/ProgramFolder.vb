@@ -95,7 +95,8 @@ Module ProgramFolder
     End Function
 
     ' Answers each dialog that opens while action runs (message boxes, and forms shown with
-    ' ShowDialog); returns their texts.
+    ' ShowDialog), on the dialog's own thread (BeginInvoke: see MainForm.OnFormThread); returns
+    ' their texts.
     Function Answering(ByVal answer As DialogResult, ByVal action As Action) As List(Of String)
         Dim texts As New List(Of String)
         Dim running As Boolean = True
@@ -103,11 +104,11 @@ Module ProgramFolder
         Dim watcher As New Threading.Thread(Sub()
                                                 While running
                                                     For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
-                                                        If f.Modal AndAlso f.Visible AndAlso f.DialogResult = DialogResult.None Then
+                                                        If f.Modal AndAlso f.Visible AndAlso f.IsHandleCreated AndAlso f.DialogResult = DialogResult.None Then
                                                             SyncLock texts
                                                                 texts.Add(If(f.GetType.Name = "MessageBoxForm", CStr(field.GetValue(f)), f.Text))
                                                             End SyncLock
-                                                            f.DialogResult = answer
+                                                            f.EndInvoke(f.BeginInvoke(New MethodInvoker(Sub() f.DialogResult = answer)))
                                                         End If
                                                     Next
                                                     Threading.Thread.Sleep(50)
@@ -123,11 +124,12 @@ Module ProgramFolder
         Return texts
     End Function
 
-    ' The main window once its sites are loaded.
+    ' The main window once its sites are loaded and its loading thread has ended.
     Function OpenMain() As MainForm
         Dim f As New MainForm
         f.Show()
-        WaitFor(Function() f.StatusBar1.Panels(0).Text.Contains("Total domains") And f.cmbDomains.Items.Count > 0)
+        Dim loading As Threading.Thread = GetType(MainForm).GetField("trLoadSites", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f)
+        WaitFor(Function() f.StatusBar1.Panels(0).Text.Contains("Total domains") And f.cmbDomains.Items.Count > 0 And Not loading.IsAlive)
         Return f
     End Function
 

@@ -77,8 +77,11 @@ Public Class GlobalSettingsForm
         sql = "Select top 1 * from users"
 
         d.open()
-        d.Fill(sql, dt)
-        d.Close()
+        Try
+            d.Fill(sql, dt)
+        Finally
+            d.Close()
+        End Try
         Try
             uid = dt.Rows(0)("uid")
             pwd = dt.Rows(0)("pwd")
@@ -217,19 +220,22 @@ Public Class GlobalSettingsForm
 
         Dim sql As String
 
-        sql = "Update T_domains set logDeleteDays= " & CStr(logDeleteDays) & ",TrafficLimit=" & CStr(DefaultTrafficLimit)
+        ' The numbers are written with a point, whatever the culture's decimal separator.
+        sql = "Update T_domains set logDeleteDays= " & CStr(logDeleteDays) & ",TrafficLimit=" & DefaultTrafficLimit.ToString(Globalization.CultureInfo.InvariantCulture)
         sql &= ",EnableTrafficLimit=" & CStr(DefaultEnableTrafficLimit) & ",TrafficAction=" & CStr(DefaultTrafficAction)
-        sql &= ",BillingCycleDay=" & CStr(DefaultBillingCycleDay)
+        sql &= ",BillingCycleDay=" & DefaultBillingCycleDay.ToString(Globalization.CultureInfo.InvariantCulture)
         sql &= " WHERE isCustom=0"
 
         Dim d As New database
         d.open()
+        Try
+            d.ExecuteNonQuery(sql)
 
-        d.ExecuteNonQuery(sql)
-
-        sql = "Update users set uid='" & txtUid.Text.Replace("'", "''") & "',pwd='" & txtPwd.Text.Replace("'", "''") & "' where id>0"
-        d.ExecuteNonQuery(sql)
-        d.Close()
+            sql = "Update users set uid='" & txtUid.Text.Replace("'", "''") & "',pwd='" & txtPwd.Text.Replace("'", "''") & "' where id>0"
+            d.ExecuteNonQuery(sql)
+        Finally
+            d.Close()
+        End Try
 
         Me.Close()
     End Sub

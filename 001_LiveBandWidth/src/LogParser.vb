@@ -39,16 +39,23 @@ Module LogParser
         ' different name is inserted as a new row.
         strSQL = "select count(*) as totalRecords from T_domains where domainID='" & safeDomainID & "' and domainName='" & safeDomainName & "'"
         db.open()
-        RecordCounts = CType(db.ExecuteScalar(strSQL), Integer)
-        db.Close()
+        Try
+            RecordCounts = CType(db.ExecuteScalar(strSQL), Integer)
+        Finally
+            db.Close()
+        End Try
         ' Only new sites get the configured defaults; existing rows keep their limits and billing
         ' settings.
         If RecordCounts = 0 Then
             strSQL = "insert into T_domains(domainID,domainName,logDeleteDays,EnableTrafficLimit,TrafficLimit,TrafficAction,BillingCycleDay)"
-            strSQL = strSQL & " values('" & safeDomainID & "','" & safeDomainName & "'," & logDeleteDays & "," & DefaultEnableTrafficLimit & "," & DefaultTrafficLimit & "," & DefaultTrafficAction & "," & DefaultBillingCycleDay & ")"
+            ' The limit is written with a point, whatever the culture's decimal separator.
+            strSQL = strSQL & " values('" & safeDomainID & "','" & safeDomainName & "'," & logDeleteDays & "," & DefaultEnableTrafficLimit & "," & DefaultTrafficLimit.ToString(Globalization.CultureInfo.InvariantCulture) & "," & DefaultTrafficAction & "," & DefaultBillingCycleDay & ")"
             db.open()
-            db.ExecuteNonQuery(strSQL)
-            db.Close()
+            Try
+                db.ExecuteNonQuery(strSQL)
+            Finally
+                db.Close()
+            End Try
         End If
     End Sub
 

@@ -74,8 +74,8 @@ Public Class MainForm
         ' bolMsg is True only for "BAD". In that case the sites are never loaded, both chart tabs
         ' and Analyze are disabled, and the loading label is hidden.
         If bolMsg = False Then
-            ' Site loading runs on its own thread. LodData ends by calling CheckData, so the "no
-            ' data" prompt and any analyzer run start from that thread.
+            ' Site loading runs on its own thread. LodData hands each change of a control, and
+            ' at its end CheckData, to the form's thread through OnFormThread.
             trLoadSites = New Threading.Thread(AddressOf LodData)
             trLoadSites.Start()
         Else
@@ -108,7 +108,7 @@ Public Class MainForm
             strMessage += "new window will appear." & vbCrLf
             strMessage += "Please don't close this window until it disappear."
 
-            Dim response As Integer = MessageBox.Show(strMessage, "LiveBandWidth", MessageBoxButtons.YesNo)
+            Dim response As Integer = MessageBox.Show(Me, strMessage, "LiveBandWidth", MessageBoxButtons.YesNo)
             If response = DialogResult.No Then
                 Exit Sub
             End If
@@ -234,22 +234,22 @@ Public Class MainForm
                 If .Rows(intCo).Item("LogExtFileBytesSent") = False Then
                     statusEnabled = "false"
                 End If
-                lvDomainsData.Items.Add(item)
+                OnFormThread(Sub() lvDomainsData.Items.Add(item))
                 ' A row is red when logging is off or LogExtFileBytesSent is False. Such sites
                 ' give no bandwidth data.
                 If intStatus = 0 Or statusEnabled = "false" Then
                     ' Items(intCo) is the row just added only because the list starts empty and
                     ' rows are added in table order.
-                    lvDomainsData.Items(intCo).ForeColor = Color.Red
+                    OnFormThread(Sub() lvDomainsData.Items(intCo).ForeColor = Color.Red)
                 End If
                 insertDomain(.Rows(intCo).Item("domainID"), .Rows(intCo).Item("domainName"))
 
             Next
 
         End With
-        lblLoading.Visible = False
+        OnFormThread(Sub() lblLoading.Visible = False)
 
-        StatusBar1.Panels(0).Text = "  Total domains: " & dsHosts.Tables(0).Rows.Count
+        OnFormThread(Sub() StatusBar1.Panels(0).Text = "  Total domains: " & dsHosts.Tables(0).Rows.Count)
 
         Dim objectDatabase As New database, objectDataReader
 
@@ -259,11 +259,11 @@ Public Class MainForm
         objectDatabase.open()
         objectDataReader = objectDatabase.ExecuteReader(sql)
         While objectDataReader.read
-            cmbDomains.Items.Add(objectDataReader("domainName"))
+            OnFormThread(Sub() cmbDomains.Items.Add(objectDataReader("domainName")))
         End While
         objectDatabase.Close()
 
-        CheckData()
+        OnFormThread(AddressOf CheckData)
 
     End Sub
     Private Sub btnExecute_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnExecute.Click
@@ -285,7 +285,8 @@ Public Class MainForm
     End Sub
     ''' <summary>
     ''' Shell waits for the console to exit, which blocks this worker thread. The controls are
-    ''' therefore re-enabled only when the analyzer has finished.
+    ''' therefore re-enabled, on the form's thread, only when the analyzer has finished, unless the
+    ''' form was closed meanwhile.
     ''' </summary>
     Public Sub executeConsoloe()
         Const strFileName As String = "LiveBandWidthConsole.exe wait"
@@ -296,12 +297,22 @@ Public Class MainForm
             writeLog(err.Message)
 
         Finally
-            btnExecute.Enabled = True
-            MenuSettings.Enabled = True
-            MenuItem7.Enabled = True
+            If Not IsDisposed Then OnFormThread(Sub()
+                                                    btnExecute.Enabled = True
+                                                    MenuSettings.Enabled = True
+                                                    MenuItem7.Enabled = True
+                                                End Sub)
 
         End Try
 
+    End Sub
+    ''' <summary>
+    ''' Runs action on the form's thread and waits for it. BeginInvoke, not Invoke: Mono raises
+    ''' Load while the form's handle is still being made, and an Invoke from LodData's thread
+    ''' then runs on that thread.
+    ''' </summary>
+    Private Sub OnFormThread(ByVal action As MethodInvoker)
+        EndInvoke(BeginInvoke(action))
     End Sub
 
     ''' <summary>
@@ -591,9 +602,9 @@ Public Class MainForm
         Chart2.Series(0).Points.Clear()
         Chart2.Title = "Total Bandwidth: " & TotalBandidth & " GB"
         Chart2.Series(0).Points.DataBindXY(dr, "DomainName", dr, "TotalBandWidth")
-        ' The X axis shows only the range 5 to 10 at first. The other sites are reached with the
+        ' The X axis shows only the range 0 to 5 at first. The other sites are reached with the
         ' 15-pixel scrollbar.
-        Chart2.ChartAreas("Default").AxisX.View.Zoom(5, 10)
+        Chart2.ChartAreas("Default").AxisX.View.Zoom(0, 5)
         Chart2.ChartAreas("Default").AxisX.ScrollBar.Size = 15
         Dim cc As Double = 0
 

@@ -18,9 +18,9 @@ Module iisCommon
         siteID = CType(domainID.Replace("W3SVC", ""), Integer)
         siteObject = GetObject("IIS://LocalHost/w3svc/" & CType(siteID, String))
         With siteObject
-            ' ServerAutoStart is saved as 0 before starting, so the site does not start
-            ' automatically with the service.
-            .ServerAutoStart = 0
+            ' ServerAutoStart is saved as 1 before starting, so the site starts again with the
+            ' service.
+            .ServerAutoStart = 1
             .setInfo()
             .start()
         End With
@@ -46,7 +46,7 @@ Module iisCommon
 
         siteObject = GetObject("IIS://LocalHost/w3svc/" & CType(siteID, String))
         With siteObject
-            ' As in StartWebSite, auto-start is saved as 0 before the site is stopped.
+            ' Auto-start is saved as 0 before the site is stopped, so it stays stopped.
             .ServerAutoStart = 0
             .setInfo()
             .stop()

@@ -14,8 +14,7 @@ Public Class iisMetaBase
     '' log file directory, the log type, whether the bytes sent are logged and
     '' the log file format.
     Public Function getSitesInfo() As DataSet
-        ' The result comes from the shared domainDT and domainDS fields. Their columns and table
-        ' are added on each call, so call this once per instance.
+        ' The result comes from the domainDT and domainDS fields, made anew on each call.
         Return getSitesInfoFromReg("W3SVC", "IIsWebServer")
     End Function
     Private Function getSitesInfoFromReg(ByVal serviceName As String, ByVal serviceClass As String) As DataSet
@@ -31,6 +30,8 @@ Public Class iisMetaBase
         Dim iisLogger As String
         Dim siteObj As Object
 
+        domainDT = New DataTable
+        domainDS = New DataSet
         ' Columns to be added to the table.
         With domainDT.Columns
             .Add("domainID", Type.GetType("System.String"))

@@ -7,6 +7,8 @@ Module LogParser
     ''' Runs Log Parser over one site's logs, adds the per-day totals to the daily and monthly
     ''' tables, optionally deletes old logs, and then applies the traffic limit. On an unknown
     ''' format, a Log Parser failure or an unreadable result it returns before any database change.
+    ''' When a day's total can't be stored it puts the checkpoint back and returns, so that the next
+    ''' run reads those entries again.
     ''' </summary>
     Public Function ProcessLogs(ByVal strId As String, ByVal strDomainName As String, ByVal strPath As String, ByVal LogFormat As String) As System.Data.DataTable
         strConnString = common.readKey("ConnectionString")
@@ -51,6 +53,10 @@ Module LogParser
                     common.WriteLog("Unknown logfile format. Exiting function.")
                     Exit Function
             End Select
+            ' The checkpoint file as this run finds it: the quoted path after -iCheckPoint:.
+            Dim checkPoint As String = Split(shellScript, "-iCheckPoint:")(1).Trim(""""c)
+            Dim oldCheckPoint() As Byte = Nothing
+            If File.Exists(checkPoint) Then oldCheckPoint = File.ReadAllBytes(checkPoint)
             Try
                 ' Waiting for Log Parser to exit ensures the XML file is complete before it is
                 ' read.
@@ -144,6 +150,8 @@ Module LogParser
                         End If
                     Catch ex As Exception
                         common.WriteLog(ex.Message)
+                        If oldCheckPoint Is Nothing Then File.Delete(checkPoint) Else File.WriteAllBytes(checkPoint, oldCheckPoint)
+                        Exit Function
                     End Try
                 End If
 
@@ -195,6 +203,7 @@ Module LogParser
             sqlcmd.ExecuteNonQuery()
         Catch ex As Exception
             common.WriteLog(ex.Message)
+            Throw
         Finally
             sqlcon.Close()
         End Try
@@ -223,6 +232,7 @@ Module LogParser
             sqlcmd.ExecuteNonQuery()
         Catch ex As Exception
             common.WriteLog(ex.Message)
+            Throw
         Finally
             sqlcon.Close()
         End Try
@@ -247,6 +257,7 @@ Module LogParser
             sqlcmd.ExecuteNonQuery()
         Catch ex As Exception
             common.WriteLog(ex.Message)
+            Throw
         Finally
             sqlcon.Close()
         End Try
@@ -275,6 +286,7 @@ Module LogParser
             sqlcmd.ExecuteNonQuery()
         Catch ex As Exception
             common.WriteLog(ex.Message)
+            Throw
         Finally
             sqlcon.Close()
         End Try
@@ -361,8 +373,9 @@ Module LogParser
         If rowCount = 0 Then
 
             sqlstr = "insert into T_domains(domainID,domainName,logDeleteDays,EnableTrafficLimit,TrafficLimit,TrafficAction,BillingCycleDay)"
+            ' The limit is written with a point, whatever the culture's decimal separator.
             sqlstr &= " values('" & Replace(domainID, "'", "''") & "','" & Replace(domainName, "'", "''") & "'," & logDeleteDays _
-                & "," & DefaultEnableTrafficLimit & "," & DefaultTrafficLimit & "," & _
+                & "," & DefaultEnableTrafficLimit & "," & DefaultTrafficLimit.ToString(Globalization.CultureInfo.InvariantCulture) & "," & _
                 DefaultTrafficAction & "," & DefaultBillingCycleDay & ")"
             db.open()
             db.ExecuteNonQuery(sqlstr)

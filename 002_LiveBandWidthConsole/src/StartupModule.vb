@@ -54,7 +54,7 @@ Module StartupModule
         If waitFlag Then
             Console.WriteLine("Done!")
             Console.WriteLine("Press any key to close this windows...")
-            Console.Read()
+            Console.ReadKey()
         End If
     End Sub
 End Module

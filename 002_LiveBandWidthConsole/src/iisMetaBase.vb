@@ -34,6 +34,8 @@ Public Class iisMetaBase
         Dim logExtFileBytesSent As String
         Dim LogFormat As String
 
+        domainDT = New DataTable
+        domainDS = New DataSet
         Dim drc As DataColumnCollection = domainDT.Columns
         drc.Add("domainID", Type.GetType("System.String"))
         drc.Add("domainName", Type.GetType("System.String"))
@@ -135,9 +137,9 @@ Module iisCommon
 
         objAdService = GetObject("IIS://LocalHost/w3svc/" & CStr(siteNumber))
 
-        ' Clears auto-start and saves it before starting, so the site will not come back on its
-        ' own after an IIS restart. StopWebSite does the same.
-        objAdService.ServerAutoStart = 0
+        ' Sets auto-start and saves it before starting, so the site comes back after an IIS
+        ' restart. StopWebSite clears it.
+        objAdService.ServerAutoStart = 1
         objAdService.setInfo()
         objAdService.start()
         objAdService = Nothing
