@@ -285,8 +285,7 @@ Public Class MainForm
     End Sub
     ''' <summary>
     ''' Shell waits for the console to exit, which blocks this worker thread. The controls are
-    ''' therefore re-enabled, on the form's thread, only when the analyzer has finished, unless the
-    ''' form was closed meanwhile.
+    ''' therefore re-enabled, on the form's thread, only when the analyzer has finished.
     ''' </summary>
     Public Sub executeConsoloe()
         Const strFileName As String = "LiveBandWidthConsole.exe wait"
@@ -297,22 +296,22 @@ Public Class MainForm
             writeLog(err.Message)
 
         Finally
-            If Not IsDisposed Then OnFormThread(Sub()
-                                                    btnExecute.Enabled = True
-                                                    MenuSettings.Enabled = True
-                                                    MenuItem7.Enabled = True
-                                                End Sub)
+            OnFormThread(Sub()
+                             btnExecute.Enabled = True
+                             MenuSettings.Enabled = True
+                             MenuItem7.Enabled = True
+                         End Sub)
 
         End Try
 
     End Sub
     ''' <summary>
-    ''' Runs action on the form's thread and waits for it. BeginInvoke, not Invoke: Mono raises
-    ''' Load while the form's handle is still being made, and an Invoke from LodData's thread
-    ''' then runs on that thread.
+    ''' Runs action on the form's thread and waits for it; nothing once the form is closed.
+    ''' BeginInvoke, not Invoke: Mono raises Load while the form's handle is still being made, and
+    ''' an Invoke from LodData's thread then runs on that thread.
     ''' </summary>
     Private Sub OnFormThread(ByVal action As MethodInvoker)
-        EndInvoke(BeginInvoke(action))
+        If Not IsDisposed Then EndInvoke(BeginInvoke(action))
     End Sub
 
     ''' <summary>
