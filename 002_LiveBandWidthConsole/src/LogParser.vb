@@ -17,7 +17,7 @@ Module LogParser
         strConnString = Replace(strConnString, "$$PATH$$", AppDomain.CurrentDomain.BaseDirectory)
         Dim dt As New DataTable
         Dim oResultDS As New DataSet
-        Dim in_ As Integer
+        Dim i As Integer
         Dim shellScript As String
         Dim appPath As String = AppDomain.CurrentDomain.BaseDirectory
         common.WriteLog("Directory: " & strPath)
@@ -85,7 +85,6 @@ Module LogParser
             Dim TrafficAction As Integer
             Dim BillingCycleDay As Integer
             Dim logDate As DateTime
-            Dim logDateTest As DateTime
             Dim TotalBandWidth As Double
 
             Dim dt1 As New DataTable
@@ -108,22 +107,20 @@ Module LogParser
 
             End With
             Dim intLogMonth As Integer
-            For in_ = 0 To dt.Rows.Count - 1
+            For i = 0 To dt.Rows.Count - 1
                 Try
-                    logDate = dt.Rows(in_).Item("oDateTime")
+                    logDate = dt.Rows(i).Item("oDateTime")
                 Catch ex As Exception
                     ' 1/1/1900 marks an unreadable date, and -1 marks an unreadable total. Rows
                     ' carrying either mark are skipped.
-                    logDateTest = #1/1/1900#
-                    logDate = logDateTest
+                    logDate = #1/1/1900#
                 End Try
                 If Not IsDate(logDate) Then
-                    logDateTest = #1/1/1900#
-                    logDate = logDateTest
+                    logDate = #1/1/1900#
                 End If
                 Try
                     ' Bytes become megabytes, so 5242880 bytes gives 5.
-                    TotalBandWidth = dt.Rows(in_).Item("totalBytes") / 1048576
+                    TotalBandWidth = dt.Rows(i).Item("totalBytes") / 1048576
                 Catch ex As Exception
                     TotalBandWidth = -1
                 End Try
@@ -298,10 +295,6 @@ Module LogParser
         Dim rowCount As Integer = 0
         Dim sqlcon As New OleDbConnection(strConnString)
         Dim sqlstr As String
-        Dim month As Integer = logDate.Month
-        Dim year As Integer = logDate.Year
-        Dim day As Integer = logDate.Day
-        Dim len As Integer = domainID.Length
         sqlstr = "select count(*) as totalRecords from T_Daily_BandWidth " & _
             "where  datediff('d',@logDate,logDate)=0 " & _
             "AND domainName=@domainName " & _
@@ -330,10 +323,6 @@ Module LogParser
         Dim rowCount As Integer = 0
         Dim sqlcon As New OleDbConnection(strConnString)
         Dim sqlstr As String
-        Dim month As Integer = logDate.Month
-        Dim year As Integer = logDate.Year
-        Dim day As Integer = logDate.Day
-        Dim len As Integer = domainID.Length
         sqlstr = "select count(*) as totalRecords from T_Monthly_BandWidth " & _
             "where  datediff('m',@logDate,logDate)=0 " & _
             "AND domainName=@domainName " & _
@@ -389,7 +378,7 @@ Module LogParser
     ByVal TrafficLimit As Double, ByVal TrafficAction As Integer, ByVal BillingCycleDay As Integer)
         Dim startDate, endDate As DateTime
         Dim TotalConsumedTraffic As Double
-        Dim [cDate] As DateTime
+        Dim lastMonth As DateTime
         ' The billing cycle runs from BillingCycleDay up to today. For example, with day 15: on
         ' the 20th it starts on the 15th of this month, and on the 10th it starts on the 15th of
         ' last month.
@@ -397,10 +386,10 @@ Module LogParser
             startDate = New DateTime(Date.Now.Year, Date.Now.Month, BillingCycleDay)
             endDate = New DateTime(Date.Now.Year, Date.Now.Month, Date.Now.Day)
         Else
-            [cDate] = Date.Now.AddMonths(-1)
+            lastMonth = Date.Now.AddMonths(-1)
             ' The day is clamped to the length of the previous month. A cycle day of 31 becomes 28
             ' in a 28-day February.
-            startDate = New DateTime([cDate].Year, [cDate].Month, Math.Min(BillingCycleDay, Date.DaysInMonth([cDate].Year, [cDate].Month)))
+            startDate = New DateTime(lastMonth.Year, lastMonth.Month, Math.Min(BillingCycleDay, Date.DaysInMonth(lastMonth.Year, lastMonth.Month)))
             endDate = New DateTime(Date.Now.Year, Date.Now.Month, Date.Now.Day)
         End If
         ' With the limit disabled, no mail is sent and the site is not stopped.
