@@ -250,7 +250,7 @@ Public Module common
         sw.Close()
         Console.WriteLine(strMessage)
     End Sub
-    Public Sub sendmail(ByVal strfrom As String, ByVal strto As String, ByVal stsubject As String, ByVal strbody As String, Optional ByVal strATTS As String = "", Optional ByVal strCC As String = "")
+    Public Sub sendmail(ByVal strfrom As String, ByVal strto As String, ByVal strSubject As String, ByVal strbody As String, Optional ByVal strATTS As String = "", Optional ByVal strCC As String = "")
 
         Dim objMessage As New System.Web.Mail.MailMessage()
         Dim strBody1 As String
@@ -282,7 +282,7 @@ Public Module common
         End If
         objMessage.Priority = System.Web.Mail.MailPriority.Normal
 
-        objMessage.Subject = stsubject
+        objMessage.Subject = strSubject
         objMessage.Body = strBody1 & strbody
         ' SmtpServer is a shared static setting, so it affects every send in the process.
         System.Web.Mail.SmtpMail.SmtpServer = LiveBandWidthConsole.common.readKey("SmtpAddress")
