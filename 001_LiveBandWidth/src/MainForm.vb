@@ -74,9 +74,9 @@ Public Class MainForm
         ' bolMsg is True only for "BAD". In that case the sites are never loaded, both chart tabs
         ' and Analyze are disabled, and the loading label is hidden.
         If bolMsg = False Then
-            ' Site loading runs on its own thread. LodData hands each change of a control, and
+            ' Site loading runs on its own thread. LoadData hands each change of a control, and
             ' at its end CheckData, to the form's thread through OnFormThread.
-            trLoadSites = New Threading.Thread(AddressOf LodData)
+            trLoadSites = New Threading.Thread(AddressOf LoadData)
             trLoadSites.Start()
         Else
             Charts.Enabled = False
@@ -94,15 +94,15 @@ Public Class MainForm
 
         Dim sql As String = "select count(*) as totalRecords from T_monthly_bandwidth"
         objectDatabase.open()
-        Dim retrunValue As Object = objectDatabase.ExecuteScalar(sql)
+        Dim returnValue As Object = objectDatabase.ExecuteScalar(sql)
         objectDatabase.Close()
         Try
-            retrunValue = Convert.ToDouble(retrunValue)
+            returnValue = Convert.ToDouble(returnValue)
         Catch ex As Exception
-            retrunValue = 0
+            returnValue = 0
         End Try
 
-        If retrunValue = 0 Then
+        If returnValue = 0 Then
             Dim strMessage As String = "Bandwidth data is not available." & vbCrLf
             strMessage += "Please Click 'yes' to analyze log files now and a "
             strMessage += "new window will appear." & vbCrLf
@@ -113,17 +113,17 @@ Public Class MainForm
                 Exit Sub
             End If
             ' Analyze, Settings and the File menu's Analyze stay disabled while the analyzer runs.
-            ' executeConsoloe re-enables them in its Finally block, even if Shell fails.
+            ' executeConsole re-enables them in its Finally block, even if Shell fails.
             btnExecute.Enabled = False
             MenuSettings.Enabled = False
             MenuItem7.Enabled = False
-            trConsole = New Threading.Thread(AddressOf executeConsoloe)
+            trConsole = New Threading.Thread(AddressOf executeConsole)
             trConsole.Start()
         End If
 
     End Sub
     ''' <summary>
-    ''' Column 0 holds the site name and column 2 the identifier, in the order LodData adds
+    ''' Column 0 holds the site name and column 2 the identifier, in the order LoadData adds
     ''' subitems. The shared fields pass the chosen site to SettingsForm.
     ''' </summary>
     Private Sub lvDomainsData_DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lvDomainsData.DoubleClick
@@ -195,16 +195,16 @@ Public Class MainForm
     ''' Fills the site list in row order. Subitems must follow the column order: name, logging,
     ''' identifier, sc-bytes, format, directory.
     ''' </summary>
-    Private Sub LodData()
+    Private Sub LoadData()
 
-        Dim objMater As New iisMetaBase
+        Dim objMetaBase As New iisMetaBase
         Dim dsHosts As DataSet, sql As String
         Dim item As ListViewItem
         Dim statusEnabled As String = "true"
         Dim intCo As Integer = 0
         Dim intStatus As Integer = 1
 
-        dsHosts = objMater.getSitesInfo()
+        dsHosts = objMetaBase.getSitesInfo()
 
         With dsHosts.Tables(0)
             For intCo = 0 To .Rows.Count - 1
@@ -279,7 +279,7 @@ Public Class MainForm
         btnExecute.Enabled = False
         MenuSettings.Enabled = False
         MenuItem7.Enabled = False
-        trConsole = New Threading.Thread(AddressOf executeConsoloe)
+        trConsole = New Threading.Thread(AddressOf executeConsole)
         trConsole.Start()
 
     End Sub
@@ -287,7 +287,7 @@ Public Class MainForm
     ''' Shell waits for the console to exit, which blocks this worker thread. The controls are
     ''' therefore re-enabled, on the form's thread, only when the analyzer has finished.
     ''' </summary>
-    Public Sub executeConsoloe()
+    Public Sub executeConsole()
         Const strFileName As String = "LiveBandWidthConsole.exe wait"
 
         Try
@@ -308,7 +308,7 @@ Public Class MainForm
     ''' <summary>
     ''' Runs action on the form's thread and waits for it; nothing once the form is closed.
     ''' BeginInvoke, not Invoke: Mono raises Load while the form's handle is still being made, and
-    ''' an Invoke from LodData's thread then runs on that thread.
+    ''' an Invoke from LoadData's thread then runs on that thread.
     ''' </summary>
     Private Sub OnFormThread(ByVal action As MethodInvoker)
         If Not IsDisposed Then EndInvoke(BeginInvoke(action))
@@ -348,20 +348,20 @@ Public Class MainForm
 
         ' BETWEEN includes both the start and the end date.
         Dim sql As String = "select count(logDate) from T_Daily_BandWidth where  " & strWhere & " logDate BETWEEN @startDate AND @EndDate "
-        Dim objectCommond As OleDb.OleDbCommand
+        Dim objectCommand As OleDb.OleDbCommand
         Try
             odb.Open()
-            objectCommond = New OleDb.OleDbCommand(sql, odb)
+            objectCommand = New OleDb.OleDbCommand(sql, odb)
             ' OleDb binds parameters by position, not by name. They must be added in placeholder
             ' order: domainName (if used), startDate, EndDate.
-            With objectCommond.Parameters
+            With objectCommand.Parameters
                 If chkAll.Checked = False Then
                     .Add("@domainName", OleDb.OleDbType.VarWChar) : .Item("@domainName").Value = cmbDomains.Text
                 End If
                 .Add("@startDate", OleDb.OleDbType.Date) : .Item("@startDate").Value = dtpStartDate.Value.ToShortDateString
                 .Add("@EndDate", OleDb.OleDbType.Date) : .Item("@EndDate").Value = dtpEndDate.Value.ToShortDateString
             End With
-            intCount = CInt(objectCommond.ExecuteScalar())
+            intCount = CInt(objectCommand.ExecuteScalar())
 
         Catch err As Exception
             MessageBox.Show("An Error occured" & vbCrLf & err.Message, "error", MessageBoxButtons.OK)
@@ -372,18 +372,18 @@ Public Class MainForm
 
         End Try
         sql = "select sum(TotalBandwidth) as totalB from T_Daily_BandWidth where  " & strWhere & "  logDate BETWEEN @startDate AND @EndDate "
-        Dim objectCommond2 As OleDb.OleDbCommand, objReturned2 As Object
+        Dim objectCommand2 As OleDb.OleDbCommand, objReturned2 As Object
         Try
             odb.Open()
-            objectCommond2 = New OleDb.OleDbCommand(sql, odb)
-            With objectCommond2.Parameters
+            objectCommand2 = New OleDb.OleDbCommand(sql, odb)
+            With objectCommand2.Parameters
                 If chkAll.Checked = False Then
                     .Add("@domainName", OleDb.OleDbType.VarWChar) : .Item("@domainName").Value = cmbDomains.Text
                 End If
                 .Add("@startDate", OleDb.OleDbType.Date) : .Item("@startDate").Value = dtpStartDate.Value.ToShortDateString
                 .Add("@EndDate", OleDb.OleDbType.Date) : .Item("@EndDate").Value = dtpEndDate.Value.ToShortDateString
             End With
-            objReturned2 = objectCommond2.ExecuteScalar()
+            objReturned2 = objectCommand2.ExecuteScalar()
 
         Catch err As Exception
             MessageBox.Show("An Error occured" & vbCrLf & err.Message, "error", MessageBoxButtons.OK)
@@ -415,14 +415,14 @@ Public Class MainForm
                              " from T_Daily_Bandwidth where  logDate BETWEEN @startDate AND @EndDate " & odGroupBy
         End If
 
-        Dim objectCommond3 As OleDb.OleDbCommand
+        Dim objectCommand3 As OleDb.OleDbCommand
         Dim myTable As DataTable
         Dim dAdapter As OleDb.OleDbDataAdapter
 
         Try
             odb.Open()
-            objectCommond3 = New OleDb.OleDbCommand(sql, odb)
-            With objectCommond3.Parameters
+            objectCommand3 = New OleDb.OleDbCommand(sql, odb)
+            With objectCommand3.Parameters
                 If chkAll.Checked = False Then
                     .Add("@domainName", OleDb.OleDbType.VarWChar) : .Item("@domainName").Value = cmbDomains.Text
                 End If
@@ -432,7 +432,7 @@ Public Class MainForm
 
             myTable = New DataTable
             dAdapter = New OleDb.OleDbDataAdapter
-            dAdapter.SelectCommand = objectCommond3
+            dAdapter.SelectCommand = objectCommand3
             dAdapter.Fill(myTable)
 
             Dim intCo As Integer, acctotal As Double
@@ -449,9 +449,9 @@ Public Class MainForm
             ' Below 1024 MB five decimals are kept so small totals don't show as 0. For example,
             ' 300 MB gives 0.29297 GB and 5120 MB gives 5.00 GB.
             If objReturned2 < 1024 Then
-                displayCahrt(showTable, FormatNumber(objReturned2 / 1024, 5))
+                displayChart(showTable, FormatNumber(objReturned2 / 1024, 5))
             Else
-                displayCahrt(showTable, FormatNumber(objReturned2 / 1024, 2))
+                displayChart(showTable, FormatNumber(objReturned2 / 1024, 2))
             End If
         Catch err As Exception
             MessageBox.Show("An Error occured" & vbCrLf & err.Message, "error", MessageBoxButtons.OK)
@@ -466,13 +466,13 @@ Public Class MainForm
     ''' X is bound to logDate and Y to TotalBandWidth. The series is declared DateTime on X, so dr
     ''' must expose those column names.
     ''' </summary>
-    Private Sub displayCahrt(ByVal dr As Object, ByVal TotalBandidth As Double)
+    Private Sub displayChart(ByVal dr As Object, ByVal TotalBandwidth As Double)
         Chart1.Visible = False
         Chart1.Series(0).Points.Clear()
         If chkAll.Checked = False Then
-            Chart1.Title = cmbDomains.Text & "(" & TotalBandidth & " GB)"
+            Chart1.Title = cmbDomains.Text & "(" & TotalBandwidth & " GB)"
         Else
-            Chart1.Title = "Total Bandwidth: " & TotalBandidth & " GB"
+            Chart1.Title = "Total Bandwidth: " & TotalBandwidth & " GB"
         End If
         Chart1.Series(0).Points.DataBindXY(dr, "logDate", dr, "TotalBandWidth")
         Chart1.Visible = True
@@ -528,15 +528,15 @@ Public Class MainForm
 
 
         Dim sql As String = "select sum(TotalBandwidth) as totalB from T_Daily_BandWidth where  logDate BETWEEN @startDate AND @EndDate "
-        Dim objectCommond As OleDb.OleDbCommand, objReturned As Object
+        Dim objectCommand As OleDb.OleDbCommand, objReturned As Object
         Try
             odb.Open()
-            objectCommond = New OleDb.OleDbCommand(sql, odb)
-            With objectCommond.Parameters
+            objectCommand = New OleDb.OleDbCommand(sql, odb)
+            With objectCommand.Parameters
                 .Add("@startDate", OleDb.OleDbType.Date) : .Item("@startDate").Value = dtpStartMonth.Value.ToShortDateString
                 .Add("@EndDate", OleDb.OleDbType.Date) : .Item("@EndDate").Value = dtpEndMonth.Value.ToShortDateString
             End With
-            objReturned = objectCommond.ExecuteScalar()
+            objReturned = objectCommand.ExecuteScalar()
 
         Catch err As Exception
             MessageBox.Show("An Error occured" & vbCrLf & err.Message, "error", MessageBoxButtons.OK)
@@ -556,19 +556,19 @@ Public Class MainForm
 
         sql = "select Sum(TotalBandWidth) as TotalBandWidth,DomainName " & _
                          " from T_Daily_BandWidth where  logDate BETWEEN @startDate AND @EndDate Group By DomainName "
-        Dim objectCommond3 As OleDb.OleDbCommand
+        Dim objectCommand3 As OleDb.OleDbCommand
         Dim dAdapter As OleDb.OleDbDataAdapter
 
         Try
             odb.Open()
-            objectCommond3 = New OleDb.OleDbCommand(sql, odb)
-            With objectCommond3.Parameters
+            objectCommand3 = New OleDb.OleDbCommand(sql, odb)
+            With objectCommand3.Parameters
                 .Add("@startDate", OleDb.OleDbType.Date) : .Item("@startDate").Value = dtpStartMonth.Value.ToShortDateString
                 .Add("@EndDate", OleDb.OleDbType.Date) : .Item("@EndDate").Value = dtpEndMonth.Value.ToShortDateString
             End With
 
             dAdapter = New OleDb.OleDbDataAdapter
-            dAdapter.SelectCommand = objectCommond3
+            dAdapter.SelectCommand = objectCommand3
             dAdapter.Fill(myTable)
 
             Dim showTable As DataView = myTable.DefaultView
@@ -582,9 +582,9 @@ Public Class MainForm
             Next
 
             If objReturned < 1024 Then
-                displayMonthlyCahrt(showTable, FormatNumber(objReturned / 1024, 5))
+                displayMonthlyChart(showTable, FormatNumber(objReturned / 1024, 5))
             Else
-                displayMonthlyCahrt(showTable, FormatNumber(objReturned / 1024, 2))
+                displayMonthlyChart(showTable, FormatNumber(objReturned / 1024, 2))
             End If
         Catch err As Exception
             MessageBox.Show("An Error occured" & vbCrLf & err.Message, "error", MessageBoxButtons.OK)
@@ -596,17 +596,15 @@ Public Class MainForm
         End Try
 
     End Sub
-    Private Sub displayMonthlyCahrt(ByVal dr As Data.DataView, ByVal TotalBandidth As Double)
+    Private Sub displayMonthlyChart(ByVal dr As Data.DataView, ByVal TotalBandwidth As Double)
 
         Chart2.Series(0).Points.Clear()
-        Chart2.Title = "Total Bandwidth: " & TotalBandidth & " GB"
+        Chart2.Title = "Total Bandwidth: " & TotalBandwidth & " GB"
         Chart2.Series(0).Points.DataBindXY(dr, "DomainName", dr, "TotalBandWidth")
         ' The X axis shows only the range 0 to 5 at first. The other sites are reached with the
         ' 15-pixel scrollbar.
         Chart2.ChartAreas("Default").AxisX.View.Zoom(0, 5)
         Chart2.ChartAreas("Default").AxisX.ScrollBar.Size = 15
-        Dim cc As Double = 0
-
         Chart2.Visible = False
         Chart2.Visible = True
 
@@ -647,7 +645,7 @@ Public Class MainForm
         btnExecute.Enabled = False
         MenuSettings.Enabled = False
         MenuItem7.Enabled = False
-        trConsole = New Threading.Thread(AddressOf executeConsoloe)
+        trConsole = New Threading.Thread(AddressOf executeConsole)
         trConsole.Start()
 
     End Sub
