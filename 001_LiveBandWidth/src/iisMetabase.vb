@@ -19,14 +19,14 @@ Public Class iisMetaBase
     End Function
     Private Function getSitesInfoFromReg(ByVal serviceName As String, ByVal serviceClass As String) As DataSet
 
-        Dim NewSiteName As String
-        Dim tmp As String
+        Dim siteID As String
+        Dim logFormat As String
         Dim i As Integer
         Dim newRow As DataRow
         Dim comment As String
         Dim webServicesObject As Object
-        Dim NewSitePath As String
-        Dim NewSiteStatus As String
+        Dim logDir As String
+        Dim bytesSentLogged As String
         Dim iisLogger As String
         Dim siteObj As Object
 
@@ -49,26 +49,26 @@ Public Class iisMetaBase
         For Each siteObj In webServicesObject
             ' When an entry in the Metabase corresponds to the service (site), it's "Class" 
             ' has to be matching the type for an IIs Web server.
-            If siteObj.Class = (serviceClass) Then
+            If siteObj.Class = serviceClass Then
                 ' The ID is the service name plus the numeric node name. For example, node "1"
                 ' gives "W3SVC1", which StartWebSite and StopWebSite turn back into 1.
-                NewSiteName = serviceName & siteObj.Name
+                siteID = serviceName & siteObj.Name
                 comment = siteObj.ServerComment
                 iisLogger = siteObj.LogType '是否启用日志
-                NewSiteStatus = siteObj.LogExtFileBytesSent '是否记录每次请求发送的字节数
+                bytesSentLogged = siteObj.LogExtFileBytesSent '是否记录每次请求发送的字节数
                 ' A site's log folder is the configured directory plus its ID. For example,
                 ' "D:\Logs" gives "D:\Logs\W3SVC1".
-                NewSitePath = ExpandPath(siteObj.LogfileDirectory) & "\" & NewSiteName
-                tmp = ReturnLogfileFormat(siteObj.LogPluginClsId) '日志文件的记录格式
+                logDir = ExpandPath(siteObj.LogfileDirectory) & "\" & siteID
+                logFormat = ReturnLogfileFormat(siteObj.LogPluginClsId) '日志文件的记录格式
 
                 newRow = domainDT.NewRow
-                newRow.Item("domainID") = NewSiteName
+                newRow.Item("domainID") = siteID
                 ' ServerComment is the site description in IIS, which need not be a host name.
                 newRow.Item("domainName") = comment
-                newRow.Item("LogDir") = NewSitePath
+                newRow.Item("LogDir") = logDir
                 newRow.Item("Logging") = iisLogger
-                newRow.Item("LogExtFileBytesSent") = NewSiteStatus
-                newRow.Item("LogFormat") = tmp
+                newRow.Item("LogExtFileBytesSent") = bytesSentLogged
+                newRow.Item("LogFormat") = logFormat
                 ' This row is added to the table.
                 domainDT.Rows.Add(newRow)
                 i = i + 1
@@ -98,7 +98,7 @@ Public Class iisMetaBase
         If Left(CStr(Path), 8) = WinDir Then
             objShell = CreateObject("WScript.Shell")
             rootPath = "HKEY_LOCAL_MACHINE\SOFTWARE\Microsoft\Windows NT\CurrentVersion\PathName"
-            ExpandPath = (objShell.RegRead(rootPath)) & Mid(Path, 9)
+            ExpandPath = objShell.RegRead(rootPath) & Mid(Path, 9)
             objShell = Nothing
         Else
             ExpandPath = Path
@@ -128,7 +128,7 @@ Public Class iisMetaBase
             Exit Function
         Else
             For Each loggerobject In LoggingDir
-                If loggerobject.Class = ("IIsLogModule") Then
+                If loggerobject.Class = "IIsLogModule" Then
                     ' The format returned is the matching logging module's metabase name. If no
                     ' module matches, "Unknown Format" is returned.
                     If loggerobject.LogModuleID = CLSID Then
