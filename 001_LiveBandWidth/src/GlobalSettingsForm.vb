@@ -2,13 +2,13 @@ Public Class GlobalSettingsForm
     Inherits System.Windows.Forms.Form
 
     Private ds As New DataSet
-    Dim p As String
+    Dim settingsFile As String
     Private Sub GlobalSettingsForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
 
-        P = AppDomain.CurrentDomain.BaseDirectory & "Settings.xml"
+        settingsFile = AppDomain.CurrentDomain.BaseDirectory & "Settings.xml"
 
-        ds.ReadXml(p)
+        ds.ReadXml(settingsFile)
 
         Dim logDeleteDays As Integer = ds.Tables("Global").Rows(0)("logDeleteDays")
         Dim EnableDelete As Boolean = ds.Tables("Global").Rows(0)("EnableDelete")
@@ -215,7 +215,7 @@ Public Class GlobalSettingsForm
         ds.Tables("Global").Rows(0)("DefaultTrafficAction") = DefaultTrafficAction
         ds.Tables("Global").Rows(0)("DefaultEnableTrafficLimit") = DefaultEnableTrafficLimit
         ds.Tables("Global").Rows(0)("DefaultBillingCycleDay") = txtDefaultBillingCycleDay.Text
-        ds.WriteXml(P)
+        ds.WriteXml(settingsFile)
 
 
         Dim sql As String
