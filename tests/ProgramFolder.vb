@@ -28,9 +28,9 @@ Module ProgramFolder
             If Directory.Exists(Path.Combine(Base, d)) Then Directory.Delete(Path.Combine(Base, d), True)
             Directory.CreateDirectory(Path.Combine(Base, d))
         Next
-        File.Copy(Path.Combine(Repo, "002_LiveBandWidthConsole/src/Settings.xml"), Path.Combine(Base, "Settings.xml"), True)
+        File.Copy(Path.Combine(Repo, "LiveBandWidthConsole/src/Settings.xml"), Path.Combine(Base, "Settings.xml"), True)
         File.Copy(Path.Combine(Repo, "stubs/metabase.xml"), Path.Combine(Base, "metabase.xml"), True)
-        File.Copy(Path.Combine(Repo, "002_LiveBandWidthConsole/src/db/LiveBandWidth.mdb"), Path.Combine(Base, "db/LiveBandWidth.mdb"), True)
+        File.Copy(Path.Combine(Repo, "LiveBandWidthConsole/src/db/LiveBandWidth.mdb"), Path.Combine(Base, "db/LiveBandWidth.mdb"), True)
         Directory.CreateDirectory(W3SVC1)
         SetRegistry("SOFTWARE\Microsoft\Windows NT\CurrentVersion", "PathName", WinDir)
         Install(Date.Today)
