@@ -15,7 +15,7 @@ Public Class ConsoleTests
         Return CDbl(Sql("select TotalBandWidth from " & table & " where domainID='" & site & "' and logDate='" & day & " 00:00:00'"))
     End Function
 
-    ' C2, C3, C6: the site comes from IIS, its W3C log is summed per day, and the day log is written.
+    ' The site comes from IIS, its W3C log is summed per day, and the day log is written.
     <Fact>
     Sub AnalyzesTheSitesLogs()
         File.WriteAllText(Path.Combine(W3SVC1, "ex261201.log"), "#Fields: date time c-ip sc-bytes" & vbCrLf & "2026-12-01 10:00:00 1.2.3.4 1048576" & vbCrLf & "2026-12-01 11:00:00 1.2.3.4 1048576" & vbCrLf)
@@ -28,7 +28,7 @@ Public Class ConsoleTests
         Assert.Contains("Found 2  MB", File.ReadAllText(Path.Combine(Base, "logs/LBW" & Date.Now.ToString("MMddyy") & ".log")))
     End Sub
 
-    ' C1: an expired evaluation stops the analyzer before it reads the sites.
+    ' An expired evaluation stops the analyzer before it reads the sites.
     <Fact>
     Sub ExpiredEvaluationStops()
         Install(Date.Today.AddDays(-31))
@@ -54,7 +54,7 @@ Public Class ConsoleTests
         Assert.Equal("BAD", common.checkEvaluation())
     End Sub
 
-    ' C3 in each format: a second run adds nothing, a line added later adds only its bytes, days of
+    ' In each log format: a second run adds nothing, a line added later adds only its bytes, days of
     ' one month add up in the monthly row, a total that can't be stored is read again by the next
     ' run; an unknown format and a missing folder are skipped.
     <Fact>
@@ -91,7 +91,7 @@ Public Class ConsoleTests
         Assert.Equal(1L, CLng(Sql("select count(*) from T_Daily_BandWidth where domainID='W3SVC3'")))
     End Sub
 
-    ' C4: old logs go when EnableDelete is true in any case, not when the site keeps them 0 days.
+    ' Old logs go when EnableDelete is true in any case, not when the site keeps them 0 days.
     <Fact>
     Sub OldLogsDeletedWhenEnabled()
         SetKey("EnableDelete", "TRUE")
@@ -108,7 +108,7 @@ Public Class ConsoleTests
         Assert.True(File.Exists(Path.Combine(W3SVC1, "ex261203.log")))
     End Sub
 
-    ' C5: over the limit (not at it) each action notifies, stops the site, or both; mail only with
+    ' Over the limit (not at it) each action notifies, stops the site, or both; mail only with
     ' EnableNotify exactly "True", and as HTML where asked.
     <Fact>
     Sub TrafficLimitActions()

@@ -18,7 +18,7 @@ Public Class FormTests
         Sql(String.Format("insert into T_Monthly_BandWidth values('{0}','{1}',{2},'{3:yyyy-MM-dd} 00:00:00')", site, name, mb, day))
     End Sub
 
-    ' G1: the evaluation on the label and status bar; expired, the charts and Analyze are off.
+    ' The evaluation on the label and status bar; expired, the charts and Analyze are off.
     <Fact>
     Sub StartShowsEvaluation()
         Monthly("W3SVC1", "Default Web Site", 1, Date.Today)
@@ -33,7 +33,7 @@ Public Class FormTests
         Assert.False(expired.Charts.Enabled Or expired.ChartsM.Enabled Or expired.btnExecute.Enabled)
     End Sub
 
-    ' G2: the sites with their columns, a red row, the count and the combo; sorting by a column.
+    ' The sites with their columns, a red row, the count and the combo; sorting by a column.
     <Fact>
     Sub SitesList()
         Monthly("W3SVC1", "Default Web Site", 1, Date.Today)
@@ -54,7 +54,7 @@ Public Class FormTests
         Assert.Equal("Default Web Site", f.lvDomainsData.Items(0).Text)
     End Sub
 
-    ' G3 and G4: an empty database offers to analyze, and so does Analyze; each runs the console,
+    ' An empty database offers to analyze, and so does Analyze; each runs the console,
     ' and the controls come back when it ends.
     <Fact>
     Sub EmptyDatabaseAndAnalyze()
@@ -79,7 +79,7 @@ Public Class FormTests
         Assert.Equal(2.0, CDbl(Sql("select TotalBandWidth from T_Monthly_BandWidth")))
     End Sub
 
-    ' G5: one site's and all sites' days between two dates, with the GB total in the title (five
+    ' One site's and all sites' days between two dates, with the GB total in the title (five
     ' places below 1024 MB, two from it on); the input errors.
     <Fact>
     Sub DailyChart()
@@ -119,7 +119,7 @@ Public Class FormTests
         Assert.Equal({"No data found for selected range.", "End date must be greater then Start date.", "Please Select Domain."}, texts.ToArray())
     End Sub
 
-    ' G6: per-site totals over the range, largest first.
+    ' Per-site totals over the range, largest first.
     <Fact>
     Sub MonthlyChart()
         Monthly("W3SVC1", "Default Web Site", 100, Date.Today.AddDays(-3))
@@ -134,7 +134,7 @@ Public Class FormTests
         Assert.Equal({"Other", "Default Web Site"}, f.Chart2.Series(0).Points.Select(Function(p) CStr(p.XValue)).ToArray())
     End Sub
 
-    ' G7: a double-click opens the site's settings; saved, they stay the site's own through a
+    ' A double-click opens the site's settings; saved, they stay the site's own through a
     ' Global settings save and are the limit the console's check uses; a bad value is refused;
     ' Stop and Start act on the site.
     <Fact>
@@ -177,7 +177,7 @@ Public Class FormTests
         Assert.Equal("0", Attribute("W3SVC/1", "ServerAutoStart"))
     End Sub
 
-    ' G8: Global settings load, refuse a notification text without its variables, save to
+    ' Global settings load, refuse a notification text without its variables, save to
     ' Settings.xml, the sites that are not custom and the web interface's user, in any culture.
     <Fact>
     Sub GlobalSettings()
@@ -212,7 +212,7 @@ Public Class FormTests
         Assert.Equal("boss", Sql("select uid from users"))
     End Sub
 
-    ' G9: the stored key and owner are shown; Register asks the validator, which refuses.
+    ' The stored key and owner are shown; Register asks the validator, which refuses.
     <Fact>
     Sub Register()
         SetKey("LicenseKey", "AAAA-BBBB-CCCC-DDDD")
@@ -228,7 +228,7 @@ Public Class FormTests
         Assert.True(f.IsDisposed)
     End Sub
 
-    ' G10: About opens; Exit asks first.
+    ' About opens; Exit asks first.
     <Fact>
     Sub AboutAndExit()
         Monthly("W3SVC1", "Default Web Site", 1, Date.Today)
